@@ -28,7 +28,7 @@ Public Class ExponentialBalanced
     Private Function ConvertSliderToParameter(ByVal value As Integer) As Double
         ' With 19 steps the divisor is 20, so slider 10 gives a = 0.50 and slider 19 gives 0.95. A
         ' slider value of 20 would make a = 1, so each pass would repeat its first sample.
-        Return CDbl(value) / CDbl(SliderStepCount + 1)
+        Return value / (SliderStepCount + 1)
     End Function
 
     Public Property SliderValue() As Integer Implements ISmoothSlider.SliderValue
